@@ -1,0 +1,103 @@
+Imports XMLKlassen.main
+Imports System.XML
+Imports System.XML.XPath
+
+Module XPATH_MOD
+
+' URLs im Dokument auslesen
+Public Sub XPATHNavi()
+  Dim NaviList As XPathNodeIterator
+  Dim nav As XPathNavigator
+
+  Dim Elem As XPathNavigator
+  Dim xNodeIterator As XPathNodeIterator
+  Dim sUrl As String
+  Dim xpathnav As New XPathDocument("..\daten\counter.xml")
+
+  nav = xpathnav.CreateNavigator()
+  NaviList = nav.Select("*//url")
+  ' Count does not advance NaviList, so the loop still starts before the first match.
+  out("Anzahl gefundener Knoten:" & NaviList.Count)
+  While NaviList.MoveNext()
+    sUrl = NaviList.Current.GetAttribute("name", "")
+    xNodeIterator = NaviList.Current.Select("count")
+    ' Assumes each url has a count child.
+    xNodeIterator.MoveNext()
+    Elem = xNodeIterator.Current
+    out(sUrl & "=" & Elem.Value)
+  End While
+End Sub
+
+Public Sub XPATH_Rekursiv_ausgeben(ByVal nav As XPathNavigator, ByVal ebene As Integer)
+  ' Wenn keine Kind als Element da ist dann zurückkehren
+  Select Case nav.NodeType
+  Case XPathNodeType.Element
+    out(Space(ebene) & nav.LocalName)
+  Case XPathNodeType.Text
+    out(Space(ebene) & nav.Value)
+  End Select
+  ' All levels share one navigator; MoveToParent returns it to this node so the caller's
+  ' MoveToNext continues among the right siblings.
+  If nav.MoveToFirstChild Then
+    Do
+      XPATH_Rekursiv_ausgeben(nav, ebene + 1)
+    Loop While nav.MoveToNext
+    nav.MoveToParent()
+    If nav.NodeType = XPathNodeType.Element Then
+    End If
+
+  End If
+
+End Sub
+' Rekursiv
+Public Sub XPATH_Rekursiv(ByVal nav As XPathNavigator)
+  ' Wenn keine Kind als Element da ist dann zurückkehren
+  If nav.MoveToFirstChild Then
+    If nav.HasAttributes Then
+      nav.MoveToFirstAttribute()
+    End If
+
+    Do
+      XPATH_Rekursiv(nav)
+    Loop While nav.MoveToNext
+    nav.MoveToParent()
+  End If
+
+End Sub
+' Speed - XPathDocument - viel schneller
+Public Sub xpath_speed_XPathDocument()
+  Dim doc As XPathDocument
+
+  ts("XPath_XPathDocument:laden")
+  doc = New XPathDocument("..\daten\preisliste.xml")
+  Dim nav As XPathNavigator
+  nav = doc.CreateNavigator()
+
+  ' The load timing also includes creating the navigator.
+  te()
+
+  ts("XPath_XPathDocument:Durchlauf")
+  XPATH_Rekursiv(nav)
+  te()
+End Sub
+' Speed - XMLDocument
+Public Sub xpath_speed_XMLDocument()
+
+  Dim doc As XmlDocument
+  ts("XPath_XMLDocument:laden")
+  doc = New XmlDocument()
+  doc.Load("..\daten\preisliste.xml")
+  Dim nav As XPathNavigator
+  ' ACHTUNG : langsame Methode
+  nav = doc.CreateNavigator()
+  te()
+
+  ts("XPath_XMLDocument:Durchlauf")
+  ' Same walk as the XPathDocument version, so the two timings differ only in the underlying
+  ' document.
+  XPATH_Rekursiv(nav)
+  te()
+End Sub
+
+
+End Module

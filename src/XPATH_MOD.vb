@@ -1,0 +1,108 @@
+Imports System.IO
+Imports System.Xml
+Imports System.Xml.XPath
+Module XPATH_MOD
+    ''' <summary>
+    ''' Within this module only XPATH reads this file. The other procedures use XML_DOC2.
+    ''' </summary>
+    Private Const XML_DOC As String = "..\daten\news.xml"
+    Private Const XML_DOC2 As String = "..\daten\hs2.xml"
+
+    Private Sub XPATH(ByVal path As String)
+        Dim XMLDoc As New Xml.XmlDocument
+        Dim node As XmlNode
+        Dim text As String
+
+        XMLDoc.Load(XML_DOC)
+        out("XPath-Ausdruck: " & path)
+        ' An expression that matches nothing gives an empty list, so only the header line is
+        ' printed.
+        For Each node In XMLDoc.SelectNodes(path)
+            text = node.InnerXml
+            out(text)
+        Next
+    End Sub
+
+    Public Sub XPATHNavi()
+        Const XPATH_STR = "//referent"
+        XMLOut(XML_DOC2)
+        out("")
+        out("--------------------------------------------")
+        out("")
+        ' The same expression runs against both document types so their timings and output can be
+        ' compared.
+        XPATH2(XPATH_STR, dtyp.XMLDocument)
+        out("")
+        out("--------------------------------------------")
+        out("")
+        XPATH2(XPATH_STR, dtyp.XPathDocument)
+        out("")
+    End Sub
+
+    Private Sub XPATH2(ByVal path As String, ByVal typ As dtyp)
+        Dim node As XPathNavigator
+        Dim text As String
+        Dim Listnode As XPathNodeIterator
+        Dim XMLDoc As XPathDocument
+        Dim XPATHDoc As XmlDocument
+
+        ' Only these two dtyp values assign Listnode. Any other value leaves it Nothing.
+        Select Case typ
+            Case dtyp.XPathDocument
+                XMLDoc = New XPathDocument(XML_DOC2)
+                ts("Test für XPathDocument - selektieren")
+                ' The timed span covers only Select, because the document is loaded before ts.
+                Listnode = XMLDoc.CreateNavigator.Select(path)
+                te()
+            Case dtyp.XMLDocument
+                XPATHDoc = New XmlDocument
+                XPATHDoc.Load(XML_DOC2)
+                ts("Test für XMLDocument - selektieren")
+                Listnode = XPATHDoc.CreateNavigator.Select(path)
+                te()
+
+        End Select
+
+        out("XPath-Ausdruck: " & path)
+        out("TYP: " & typ.ToString)
+
+        For Each node In Listnode
+            ' Value is the concatenated text of the node and all its descendants.
+            out(mydecode(node.Value))
+        Next
+    End Sub
+
+    Public Sub xpath_speed_XPathDocument()
+        Dim Doc As New XPathDocument(XML_DOC2)
+        Dim Listnode As XPathNodeIterator
+        Dim node As XPathNavigator
+
+        ts("XPath:XpathDocument")
+        Listnode = Doc.CreateNavigator.Select("//referent")
+        te()
+        ' The empty loop walks the iterator outside the timed span.
+        For Each node In Listnode
+        Next
+
+    End Sub
+
+    Public Sub xpath_speed_XMLDocument()
+        Dim XPATHDoc As XmlDocument
+        Dim Listnode As XPathNodeIterator
+        Dim node As XPathNavigator
+
+
+        ' Here Load falls inside the timed span, whereas xpath_speed_XPathDocument builds its
+        ' document before ts.
+        ts("XPath:XpathDocument")
+        XPATHDoc = New XmlDocument
+        XPATHDoc.Load(XML_DOC2)
+        Listnode = XPATHDoc.CreateNavigator.Select("//referent")
+        te()
+
+        For Each node In Listnode
+        Next
+    End Sub
+
+
+End Module
