@@ -369,12 +369,12 @@ Module ADONET
         DA.Fill(DS, "EDV-Antik")
 
         ' The document is synchronized with DS, so edits to its nodes write through to the rows.
-        Dim XMLDoc As New Xml.XmlDataDocument(DS)
+        Dim XMLDoc As New System.Xml.XmlDataDocument(DS)
 
         out(XMLDoc.OuterXml)
 
         ' gewünschten Datensatz suchen und Element manipulieren
-        Dim PA As Xml.XmlNode = _
+        Dim PA As System.Xml.XmlNode = _
             XMLDoc.SelectSingleNode("*//EDV-Antik[Name='Amiga 500']/Preis")
         ' Editing an XmlDataDocument through the XML API throws InvalidOperationException while
         ' constraints are enforced.

@@ -166,7 +166,7 @@ Public Class XMLWriterDemo
         ' False keeps the XML declaration written by WriteStartDocument.
         XmlSettings.OmitXmlDeclaration = False
 
-        Dim XmlDoc As XmlWriter = XmlWriter.Create("..\..\daten\Flugliste.xml", XmlSettings)
+        Dim XmlDoc As XmlWriter = System.Xml.XmlWriter.Create("..\..\daten\Flugliste.xml", XmlSettings)
         XmlDoc.WriteStartDocument()
         XmlDoc.WriteComment("Exportiert am/um: " & Date.Now)
         XmlDoc.WriteStartElement("Fluege")

@@ -2,31 +2,7 @@ Imports XMLKlassen.main
 Imports System.XML
 Imports System.XML.XPath
 
-Module XPATH_MOD
-
-' URLs im Dokument auslesen
-Public Sub XPATHNavi()
-  Dim NaviList As XPathNodeIterator
-  Dim nav As XPathNavigator
-
-  Dim Elem As XPathNavigator
-  Dim xNodeIterator As XPathNodeIterator
-  Dim sUrl As String
-  Dim xpathnav As New XPathDocument("..\daten\counter.xml")
-
-  nav = xpathnav.CreateNavigator()
-  NaviList = nav.Select("*//url")
-  ' Count does not advance NaviList, so the loop still starts before the first match.
-  out("Anzahl gefundener Knoten:" & NaviList.Count)
-  While NaviList.MoveNext()
-    sUrl = NaviList.Current.GetAttribute("name", "")
-    xNodeIterator = NaviList.Current.Select("count")
-    ' Assumes each url has a count child.
-    xNodeIterator.MoveNext()
-    Elem = xNodeIterator.Current
-    out(sUrl & "=" & Elem.Value)
-  End While
-End Sub
+Partial Module XPATH_MOD
 
 Public Sub XPATH_Rekursiv_ausgeben(ByVal nav As XPathNavigator, ByVal ebene As Integer)
   ' Wenn keine Kind als Element da ist dann zurückkehren

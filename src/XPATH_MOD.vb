@@ -1,15 +1,31 @@
 Imports System.IO
 Imports System.Xml
 Imports System.Xml.XPath
-Module XPATH_MOD
+Partial Module XPATH_MOD
     ''' <summary>
     ''' Within this module only XPATH reads this file. The other procedures use XML_DOC2.
     ''' </summary>
     Private Const XML_DOC As String = "..\daten\news.xml"
     Private Const XML_DOC2 As String = "..\daten\hs2.xml"
 
+    Enum dtyp
+        XMLDocument
+        XPathDocument
+    End Enum
+
+    Private Sub XMLOut(ByVal datei As String)
+        XPATH_Rekursiv_ausgeben(New XPathDocument(datei).CreateNavigator, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Values hold names encoded as in XML_MISC (e.g. _x0020_ for a space).
+    ''' </summary>
+    Private Function mydecode(ByVal s As String) As String
+        Return XmlConvert.DecodeName(s)
+    End Function
+
     Private Sub XPATH(ByVal path As String)
-        Dim XMLDoc As New Xml.XmlDocument
+        Dim XMLDoc As New System.Xml.XmlDocument
         Dim node As XmlNode
         Dim text As String
 
@@ -71,38 +87,5 @@ Module XPATH_MOD
             out(mydecode(node.Value))
         Next
     End Sub
-
-    Public Sub xpath_speed_XPathDocument()
-        Dim Doc As New XPathDocument(XML_DOC2)
-        Dim Listnode As XPathNodeIterator
-        Dim node As XPathNavigator
-
-        ts("XPath:XpathDocument")
-        Listnode = Doc.CreateNavigator.Select("//referent")
-        te()
-        ' The empty loop walks the iterator outside the timed span.
-        For Each node In Listnode
-        Next
-
-    End Sub
-
-    Public Sub xpath_speed_XMLDocument()
-        Dim XPATHDoc As XmlDocument
-        Dim Listnode As XPathNodeIterator
-        Dim node As XPathNavigator
-
-
-        ' Here Load falls inside the timed span, whereas xpath_speed_XPathDocument builds its
-        ' document before ts.
-        ts("XPath:XpathDocument")
-        XPATHDoc = New XmlDocument
-        XPATHDoc.Load(XML_DOC2)
-        Listnode = XPATHDoc.CreateNavigator.Select("//referent")
-        te()
-
-        For Each node In Listnode
-        Next
-    End Sub
-
 
 End Module

@@ -15,7 +15,7 @@ Module main
     Public Sub ablauf()
     End Sub
 
-    <STAThread()> Sub a()
+    <STAThread()> Sub Main()
         o.Show()
         Application.DoEvents()
 
