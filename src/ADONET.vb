@@ -401,7 +401,7 @@ Module ADONET
     Sub ADONET_DSXML3()
         Dim DS As New DataSet
 
-        Dim fs As New System.IO.FileStream("..\DATEN\hs.xml", System.IO.FileMode.Open, _
+        Dim fs As New System.IO.FileStream("..\daten\hs.xml", System.IO.FileMode.Open, _
                     System.IO.FileAccess.Read)
         Dim sr As New System.IO.StreamReader(fs)
         ' Without a schema, ReadXml infers one. Nested repeating elements become tables linked by

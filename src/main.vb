@@ -39,7 +39,7 @@ Module main
     Sub outnn(ByVal s As Object)
         Console.WriteLine(s)
         With o.F_Output
-            .Text &= s & ControlChars.Cr
+            .Text &= s & ControlChars.Lf
         End With
         ' DoEvents repaints the window after every line.
         Application.DoEvents()

@@ -18,7 +18,7 @@ Module XLST
         ' Create an XPathDocument to pass to the Transform method
         Dim myxpathdoc As New XPath.XPathDocument("..\daten\hs2.xml")
         ' Create the output stream.
-        Dim myFileStr As New FileStream("..\Daten\hs.htm", FileMode.Create)
+        Dim myFileStr As New FileStream("..\daten\hs.htm", FileMode.Create)
         ' Transform to the output stream.
         myxslt.Transform(myxpathdoc, Nothing, myFileStr)
         ' The file is closed before the second transform. The same XPathDocument is reused as
