@@ -242,7 +242,9 @@ Friend Class XPathNavigatorDemos
     ''' </summary>
     <AutoRunAttribute()> _
     Public Sub Abflughaefen()
-        Dim Doc As New XPathDocument(DATEI)
+        ' An XPathDocument is read-only; SetValue below needs a navigator over an XmlDocument.
+        Dim Doc As New XmlDocument()
+        Doc.Load(DATEI)
         Dim FoundNodes As XPathNodeIterator
         Dim Navigator As XPathNavigator = Doc.CreateNavigator()
         ' From the document root, * is the root element and //Flug finds every Flug element at

@@ -31,25 +31,30 @@ Namespace de.ZentaVia.DemoViewer
 
     Public Module Program
         Public Sub Main(ByVal args As String())
-            Dim asm As [Assembly] = [Assembly].LoadFrom(args(0))
-            For Each t As Type In asm.GetTypes()
-                If Not t.IsDefined(GetType(DemoAttribute), False) Then Continue For
-                For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Instance)
-                    Dim gewaehlt As Boolean
-                    If args.Length > 1 Then
-                        gewaehlt = Array.IndexOf(args, t.Name & "." & m.Name, 1) > 0
-                    Else
-                        gewaehlt = m.IsDefined(GetType(AutoRunAttribute), False)
-                    End If
-                    If Not gewaehlt Then Continue For
-                    Demo.PrintHeader(t.Name & "." & m.Name)
-                    Try
-                        m.Invoke(Activator.CreateInstance(t, True), Nothing)
-                    Catch ex As TargetInvocationException
-                        Demo.Print("Fehler: " & ex.InnerException.Message)
-                    End Try
-                Next
+            Dim demos As New List(Of MethodInfo)
+            For Each t As Type In [Assembly].LoadFrom(args(0)).GetTypes()
+                If t.IsDefined(GetType(DemoAttribute), False) Then demos.AddRange(t.GetMethods(BindingFlags.Public Or BindingFlags.Instance))
             Next
+            If args.Length > 1 Then
+                For i As Integer = 1 To args.Length - 1
+                    For Each m As MethodInfo In demos
+                        If m.ReflectedType.Name & "." & m.Name = args(i) Then Ausfuehren(m)
+                    Next
+                Next
+            Else
+                For Each m As MethodInfo In demos
+                    If m.IsDefined(GetType(AutoRunAttribute), False) Then Ausfuehren(m)
+                Next
+            End If
+        End Sub
+
+        Private Sub Ausfuehren(ByVal m As MethodInfo)
+            Demo.PrintHeader(m.ReflectedType.Name & "." & m.Name)
+            Try
+                m.Invoke(Activator.CreateInstance(m.ReflectedType, True), Nothing)
+            Catch ex As TargetInvocationException
+                Demo.Print("Fehler: " & ex.InnerException.Message)
+            End Try
         End Sub
     End Module
 
