@@ -13,6 +13,7 @@ Module main
     Private o As New output
 
     Public Sub ablauf()
+        ADONET_ablauf()
     End Sub
 
     <STAThread()> Sub Main()

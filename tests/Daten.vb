@@ -7,13 +7,17 @@ Module Daten
     ''' Files the jobs write (ignored by git), left out of the copy.
     ''' </summary>
     Private ReadOnly Erzeugt As String() = {"preisliste.xml", "hs.htm", "Flugliste.htm", "EDVShop.mdb"}
+    Private letzte As String
 
     ''' <summary>
     ''' Copies src/daten to a new folder and makes its subfolder (bin for the window, bin\Debug
-    ''' for the demo host) the working directory. Returns the copy's daten folder.
+    ''' for the demo host) the working directory, and deletes the copy before it. Returns the
+    ''' copy's daten folder.
     ''' </summary>
     Function Kopie(ByVal arbeitsordner As String) As String
+        If letzte IsNot Nothing Then Directory.Delete(letzte, True)
         Dim wurzel As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        letzte = wurzel
         Dim quelle As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "daten")
         Dim ziel As String = Directory.CreateDirectory(Path.Combine(wurzel, "daten")).FullName
         For Each datei As String In Directory.GetFiles(quelle)
