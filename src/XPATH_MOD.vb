@@ -18,7 +18,7 @@ Partial Module XPATH_MOD
     End Sub
 
     ''' <summary>
-    ''' Values hold names encoded as in XML_MISC (e.g. _x0020_ for a space).
+    ''' Decodes names encoded as in XML_MISC (e.g. _x0020_ back to a space).
     ''' </summary>
     Private Function mydecode(ByVal s As String) As String
         Return XmlConvert.DecodeName(s)
