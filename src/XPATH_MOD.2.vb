@@ -31,6 +31,7 @@ Public Sub XPATH_Rekursiv(ByVal nav As XPathNavigator)
   If nav.MoveToFirstChild Then
     If nav.HasAttributes Then
       nav.MoveToFirstAttribute()
+      nav.MoveToParent()
     End If
 
     Do

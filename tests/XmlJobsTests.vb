@@ -72,6 +72,13 @@ Public Class XmlJobsTests
     End Sub
 
     <Fact>
+    Sub XPATH_Rekursiv_kehrt_ueber_Elemente_mit_Attributen_zum_Ausgangsknoten_zurueck()
+        Dim nav As XPathNavigator = New XPathDocument(Path.Combine(daten, "counter.xml")).CreateNavigator()
+        XPATH_Rekursiv(nav)
+        Assert.Equal(XPathNodeType.Root, nav.NodeType)
+    End Sub
+
+    <Fact>
     Sub Clear_und_Zeilennummern()
         Dim o As output = GetType(main).GetField("o", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         o.Show()
