@@ -286,7 +286,10 @@ Public Class SchemaInferenceDemos
 
         ' Use the schema inference object to infer a schema.
         schemaSet = r.InferSchema(schemaReader)
-        schemaSet = r.InferSchema(schemaReader2)
+        ' Refines the set inferred from the first file, so the schema fits both files.
+        schemaSet = r.InferSchema(schemaReader2, schemaSet)
+        schemaReader.Close()
+        schemaReader2.Close()
 
         ' Print the result to the console.
         Demo.Print("Ausgabe der generierten Schemata...")

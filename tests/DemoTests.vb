@@ -72,6 +72,10 @@ Public Class DemoTests
         File.Delete(Path.Combine(daten, "Flugliste1.xsd"))
         Host("SchemaInferenceDemos.SchemaFuerFluegeXMLErzeugen")
         Assert.Contains("name=""Plaetze"" type=""xs:unsignedShort""", File.ReadAllText(Path.Combine(daten, "Flugliste1.xsd")))
+        Dim liste As String = Path.Combine(daten, "Flugliste.xml")
+        File.WriteAllText(liste, File.ReadAllText(liste).Replace("<Flug ID=""101"">", "<Flug ID=""1001"">"))
+        Host("SchemaInferenceDemos.SchemaFuerFluegeXMLErzeugen")
+        Assert.Contains("Validierung erfolgreich beendet!", Host("XMLReaderDemo.LeseFlugdaten3"))
     End Sub
 
     <Fact>
