@@ -382,10 +382,10 @@ Module ADONET
 
         Dim AltPreis, NeuPreis As Double
 
-        AltPreis = CDbl(PA.InnerText)
+        AltPreis = System.Xml.XmlConvert.ToDouble(PA.InnerText)
         ' 100 becomes 150. Unlike the percentage increase above, nothing is rounded here.
         NeuPreis = AltPreis * 1.5
-        PA.InnerText = NeuPreis.ToString()
+        PA.InnerText = System.Xml.XmlConvert.ToString(NeuPreis)
 
         out("Preis wurde von " & AltPreis & " DM auf " & NeuPreis & " DM erhöht!")
         out("--- DataSet nach Änderung:")
@@ -407,6 +407,7 @@ Module ADONET
         ' Without a schema, ReadXml infers one. Nested repeating elements become tables linked by
         ' relations, which is what the loop below lists.
         DS.ReadXml(sr)
+        sr.Close()
 
         Dim DT As DataTable
         Dim DR As DataRelation

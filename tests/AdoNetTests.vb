@@ -32,6 +32,20 @@ Public Class AdoNetTests
     End Sub
 
     <Fact>
+    Sub Button11_liest_und_speichert_Dezimalpreise_unabhaengig_von_der_Kultur()
+        Dim sql As String = Path.Combine(daten, "EDVShop.sql")
+        File.WriteAllText(sql, File.ReadAllText(sql).Replace("'Amiga 500', 100,", "'Amiga 500', 100.5,"))
+        Dim kultur As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Contains("Preis wurde von 100,5 DM auf 150,75 DM erhöht!", Klick(Function(o) o.Button11))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+        Assert.Contains("<Preis>150.75</Preis>", Ausgabe(AddressOf ADONET_DSXML1))
+    End Sub
+
+    <Fact>
     Sub Button12_listet_die_Buecher_von_hs_xml_und_oeffnet_die_Buchliste()
         Dim text As String = Klick(Function(o) o.Button12)
         Assert.Contains(vbTab & " - buch", text)
