@@ -23,7 +23,7 @@ Module ADONET_Hilfsroutinen
             Zeile = ""
             For Each Spaltenname In DT.Columns
                 ' Trennzeichen beim zweiten Mal einsetzen
-                Zeile &= IIf(Zeile <> "", ";", "").ToString
+                Zeile &= IIf(Spaltenname.Ordinal > 0, ";", "").ToString
                 Zeile &= Datensatz.Item(Spaltenname.ColumnName).ToString
             Next
             csv &= Zeile & Chr(13)

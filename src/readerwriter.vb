@@ -14,16 +14,17 @@ Module ReaderWriter
     Sub xmlreader1()
         Dim strMsg As String
         Console.WriteLine("test")
-        Dim reader As New XmlTextReader(DATEI)
-        Do While reader.Read
-            If reader.Name = "url" Then
-                Dim doc As New XmlDocument
-                ' ReadOuterXml consumes the whole url element, including its children, and each
-                ' element is parsed into its own XmlDocument.
-                doc.LoadXml(reader.ReadOuterXml)
-                MsgBox(doc.InnerXml)
-            End If
-        Loop
+        Using reader As New XmlTextReader(DATEI)
+            Do While reader.Read
+                If reader.Name = "url" Then
+                    Dim doc As New XmlDocument
+                    ' ReadOuterXml consumes the whole url element, including its children, and each
+                    ' element is parsed into its own XmlDocument.
+                    doc.LoadXml(reader.ReadOuterXml)
+                    MsgBox(doc.InnerXml)
+                End If
+            Loop
+        End Using
     End Sub
 
     Sub xmlreader_speed()

@@ -19,9 +19,12 @@ Module ValidatingReader
         AddHandler vr.ValidationEventHandler, AddressOf ValidationsFehler
         out("Validierung beginnt...")
         ' Reading through to the end is what drives the validation.
-        Do While vr.Read
-        Loop
-        vr.Close()
+        Try
+            Do While vr.Read
+            Loop
+        Finally
+            vr.Close()
+        End Try
         If Fehler Then
             out("Validierung fehlgeschlagen!")
         Else

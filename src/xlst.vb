@@ -18,12 +18,12 @@ Module XLST
         ' Create an XPathDocument to pass to the Transform method
         Dim myxpathdoc As New XPath.XPathDocument("..\daten\hs2.xml")
         ' Create the output stream.
-        Dim myFileStr As New FileStream("..\daten\hs.htm", FileMode.Create)
-        ' Transform to the output stream.
-        myxslt.Transform(myxpathdoc, Nothing, myFileStr)
-        ' The file is closed before the second transform. The same XPathDocument is reused as
-        ' input.
-        myFileStr.Close()
+        Using myFileStr As New FileStream("..\daten\hs.htm", FileMode.Create)
+            ' Transform to the output stream.
+            myxslt.Transform(myxpathdoc, Nothing, myFileStr)
+            ' The file is closed before the second transform. The same XPathDocument is reused as
+            ' input.
+        End Using
         ' Create the output stream.
         Dim myTextWriter As TextWriter = Console.Out
         ' Transform to the output stream.
