@@ -27,15 +27,13 @@ Partial Module XPATH_MOD
     Private Sub XPATH(ByVal path As String)
         Dim XMLDoc As New System.Xml.XmlDocument
         Dim node As XmlNode
-        Dim text As String
 
         XMLDoc.Load(XML_DOC)
         out("XPath-Ausdruck: " & path)
         ' An expression that matches nothing gives an empty list, so only the header line is
         ' printed.
         For Each node In XMLDoc.SelectNodes(path)
-            text = node.InnerXml
-            out(text)
+            out(node.InnerXml)
         Next
     End Sub
 
@@ -57,24 +55,23 @@ Partial Module XPATH_MOD
 
     Private Sub XPATH2(ByVal path As String, ByVal typ As dtyp)
         Dim node As XPathNavigator
-        Dim text As String
         Dim Listnode As XPathNodeIterator
-        Dim XMLDoc As XPathDocument
-        Dim XPATHDoc As XmlDocument
+        Dim XPATHDoc As XPathDocument
+        Dim XMLDoc As XmlDocument
 
         ' Only these two dtyp values assign Listnode. Any other value leaves it Nothing.
         Select Case typ
             Case dtyp.XPathDocument
-                XMLDoc = New XPathDocument(XML_DOC2)
+                XPATHDoc = New XPathDocument(XML_DOC2)
                 ts("Test für XPathDocument - selektieren")
                 ' The timed span covers only Select, because the document is loaded before ts.
-                Listnode = XMLDoc.CreateNavigator.Select(path)
+                Listnode = XPATHDoc.CreateNavigator.Select(path)
                 te()
             Case dtyp.XMLDocument
-                XPATHDoc = New XmlDocument
-                XPATHDoc.Load(XML_DOC2)
+                XMLDoc = New XmlDocument
+                XMLDoc.Load(XML_DOC2)
                 ts("Test für XMLDocument - selektieren")
-                Listnode = XPATHDoc.CreateNavigator.Select(path)
+                Listnode = XMLDoc.CreateNavigator.Select(path)
                 te()
 
         End Select
