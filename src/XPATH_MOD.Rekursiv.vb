@@ -19,9 +19,6 @@ Public Sub XPATH_Rekursiv_ausgeben(ByVal nav As XPathNavigator, ByVal ebene As I
       XPATH_Rekursiv_ausgeben(nav, ebene + 1)
     Loop While nav.MoveToNext
     nav.MoveToParent()
-    If nav.NodeType = XPathNodeType.Element Then
-    End If
-
   End If
 
 End Sub

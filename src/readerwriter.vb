@@ -12,7 +12,6 @@ Module ReaderWriter
     ''' </summary>
     Const DATEI = "..\daten\counter.xml"
     Sub xmlreader1()
-        Dim strMsg As String
         Console.WriteLine("test")
         Using reader As New XmlTextReader(DATEI)
             Do While reader.Read
@@ -70,7 +69,6 @@ Module ReaderWriter
     End Sub
 
     Sub xmlreader3()
-        Dim Document As New XmlDocument
         Dim reader As New XmlTextReader(DATEI)
         Do While reader.Read
             ' Carriage returns are stripped so CR LF line breaks print as single breaks.
