@@ -16,7 +16,7 @@ Module ADONET_Hilfsroutinen
             csv &= IIf(csv <> "", ";", "").ToString
             csv &= Spaltenname.ColumnName
         Next
-        csv &= Chr(13)
+        csv &= vbCr
 
         Dim Datensatz As DataRow
         For Each Datensatz In DT.Rows
@@ -26,7 +26,7 @@ Module ADONET_Hilfsroutinen
                 Zeile &= IIf(Spaltenname.Ordinal > 0, ";", "").ToString
                 Zeile &= Datensatz.Item(Spaltenname.ColumnName).ToString
             Next
-            csv &= Zeile & Chr(13)
+            csv &= Zeile & vbCr
         Next
         Return csv
     End Function

@@ -162,7 +162,7 @@ Public Class XMLWriterDemo
         Dim XmlSettings As New XmlWriterSettings
 
         XmlSettings.Indent = True
-        XmlSettings.IndentChars = Chr(9)
+        XmlSettings.IndentChars = vbTab
         ' False keeps the XML declaration written by WriteStartDocument.
         XmlSettings.OmitXmlDeclaration = False
 
