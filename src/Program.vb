@@ -1,8 +1,8 @@
 Imports System.Xml
 Imports System.Data.SqlClient
 Imports System.Xml.XPath
-Imports system.xml.Schema
-Imports system.Xml.Xsl
+Imports System.Xml.Schema
+Imports System.Xml.Xsl
 Imports de.ZentaVia.DemoViewer
 Imports System.IO
 

@@ -1,6 +1,6 @@
 Imports XMLKlassen.main
 Imports System.Xml
-Imports System.XML.XPath
+Imports System.Xml.XPath
 
 Module XML
 
@@ -11,7 +11,7 @@ Const DATEI As String = "..\daten\counter.xml"
 Public Sub xml_DOM1()
   Dim UrlList As XmlNodeList
   Dim Url As XmlElement
-  Dim doc As New XMLDocument()
+  Dim doc As New XmlDocument()
   doc.Load(DATEI)
   ' Finds url elements at any depth below the root element.
   UrlList = doc.SelectNodes("*//url")
@@ -22,13 +22,13 @@ Public Sub xml_DOM1()
 End Sub
 
 Public Sub xml_DOM4()
-  Dim doc As New XMLDocument()
+  Dim doc As New XmlDocument()
   doc.LoadXml("<Website><Url>http://www.ZentaVia.de</Url></Website>")
   out(doc.InnerXml)
 End Sub
 
 Public Sub xml_DOM2()
-  Dim doc As New XMLDocument()
+  Dim doc As New XmlDocument()
   Dim node As XmlElement
   doc.Load(DATEI)
   ' The file must hold a url named '/default.asp'; otherwise node is Nothing.
@@ -50,7 +50,7 @@ End Sub
 ' Dom
 Public Sub xml_DOM3()
   Dim Attrib As XmlAttribute
-  Dim doc As New XMLDocument()
+  Dim doc As New XmlDocument()
   doc.Load(DATEI)
   Dim i As XmlElement = doc.SelectSingleNode("counter")
   Dim neu As XmlElement

@@ -1,6 +1,6 @@
 Imports XMLKlassen.main
-Imports System.XML
-Imports System.XML.XPath
+Imports System.Xml
+Imports System.Xml.XPath
 
 Partial Module XPATH_MOD
 
