@@ -52,23 +52,23 @@ Public Sub xml_DOM3()
   Dim Attrib As XmlAttribute
   Dim doc As New XmlDocument()
   doc.Load(DATEI)
-  Dim i As XmlElement = doc.SelectSingleNode("counter")
+  Dim Vater As XmlElement = doc.SelectSingleNode("counter")
   Dim neu As XmlElement
   neu = doc.CreateNode(XmlNodeType.Element, "url", "")
-  i.AppendChild(neu)
+  Vater.AppendChild(neu)
   Attrib = doc.CreateAttribute("name")
   Attrib.Value = "/menu.asp"
   neu.SetAttributeNode(Attrib)
   ' From here on the new elements go into the new url instead of under counter.
-  i = neu
+  Vater = neu
   neu = doc.CreateNode(XmlNodeType.Element, "aktiv", "")
-  i.AppendChild(neu)
+  Vater.AppendChild(neu)
   neu = doc.CreateNode(XmlNodeType.Element, "count", "")
   neu.InnerText = "1"
-  i.AppendChild(neu)
+  Vater.AppendChild(neu)
   neu = doc.CreateNode(XmlNodeType.Element, "lastaccess", "")
   neu.InnerText = Date.Now
-  i.AppendChild(neu)
+  Vater.AppendChild(neu)
 
   out(doc.InnerXml)
   doc.Save(DATEI)
