@@ -14,7 +14,7 @@ Public Class output
         'Add any initialization after the InitializeComponent() call
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Ende.Click
+    Private Sub B_Ende_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Ende.Click
         ' End stops the process at once, so no closing events or Dispose run after this line.
         ende = True
         End
@@ -27,17 +27,17 @@ Public Class output
 
     End Sub
 
-    Private Sub F_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Start.Click
+    Private Sub B_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Start.Click
         ablauf()
     End Sub
 
-    Private Sub F_Clear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Clear.Click
+    Private Sub B_Clear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Clear.Click
         F_Output.Clear()
         ' counter is reset along with the window text.
         counter = 0
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles F_Zeilennummern.CheckedChanged
+    Private Sub F_Zeilennummern_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles F_Zeilennummern.CheckedChanged
 
     End Sub
 
@@ -45,7 +45,7 @@ Public Class output
         xml_DOM1()
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         xml_DOM2()
     End Sub
 
